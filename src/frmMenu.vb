@@ -19,14 +19,16 @@ Public Class frmMenu
             ' Any load failure, whatever its cause, is reported as "not a picture".
             Try
                 'Betölti a képet
+                If Kep IsNot Nothing Then Kep.Dispose()
                 Kep = Image.FromFile(KepFajlNev)
                 'Megnézi, hogy jó méretű-e
                 If Kep.Height < 160 Or Kep.Width < 160 Or Kep.Height > 840 Or Kep.Width > 840 Then
                     ' Both sides must be 160–840 inclusive, so a 160*840 picture passes and
                     ' 159*500 does not.
                     MessageBox.Show("Ez a kép " & Kep.Width & "*" & Kep.Height & " méretű. Mindkét méretnek 160 és 840 közé kell esnie!", "Rossz méretű kép", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    ' Kep keeps the rejected image, so only KepFajlNev tells whether a valid
+                    ' The rejected image is released, so only KepFajlNev tells whether a valid
                     ' picture is chosen.
+                    Kep.Dispose()
                     KepFajlNev = "-"
                     lblKep.Text = "Kép: nincs kiválasztva"
                 Else

@@ -78,7 +78,8 @@ Public Class frmTiliToli
                     Mozgat("L")
             End Select
         Next i
-        Jatekban = True
+        ' If the shuffle happened to end solved, KeszE has filled the gap and ended the game.
+        Jatekban = Melyik(LyukX, LyukY) = 100
     End Sub
     Public Sub KeszE()
         Dim i As Integer, j As Integer
